@@ -9,11 +9,24 @@ Public Class WebForm1
     Inherits System.Web.UI.Page
     Private dd As New DummyData
     ''' <summary>
-    ''' Shared fields hold one value for the whole application, not per user, and keep it across
-    ''' postbacks.
+    ''' Kept in the page's view state, so each user's page holds its own value across postbacks.
     ''' </summary>
-    Private Shared isGrid As Boolean = False
-    Private Shared isChart As Boolean = False
+    Private Property isGrid As Boolean
+        Get
+            Return ViewState("isGrid")
+        End Get
+        Set(value As Boolean)
+            ViewState("isGrid") = value
+        End Set
+    End Property
+    Private Property isChart As Boolean
+        Get
+            Return ViewState("isChart")
+        End Get
+        Set(value As Boolean)
+            ViewState("isChart") = value
+        End Set
+    End Property
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If IsPostBack = False Then
             ' Only on the first request, since each call adds another detail table.

@@ -47,6 +47,10 @@ Public Class PageTests
         Assert.DoesNotContain("RadHtmlChart1", answer)
         Assert.DoesNotContain("rgExpandCol", answer)
         Assert.Matches("\|scriptStartupBlock\|[^|]*\|[^|]*WindowResize\(", answer)
+        ' The choice stays with the page that made it: a page opened afterwards binds no data.
+        Using client As New WebClient With {.Encoding = Encoding.UTF8}
+            Assert.Contains("No records to display", client.DownloadString(Url))
+        End Using
     End Sub
 
     <Fact>
