@@ -181,7 +181,7 @@ Public Class DummyData
 
     Public Function GetRandomString(ByVal iLength As Integer) As String
         Dim sRndString As String = ""
-        Dim rndNum As New System.Random
+        Dim rndNum As System.Random = rn
         Dim iRnd As Integer
 
         ' An iLength of zero or less returns an empty string.
@@ -204,7 +204,7 @@ Public Class DummyData
 
         ' A len of zero or less returns an empty string.
         For i = 0 To len - 1
-            value += chars(random.[Next](chars.Length - 1))
+            value += chars(random.[Next](chars.Length))
 
         Next
         ' IIf evaluates both arguments, so ToUpper always runs. Its Object result is converted to
