@@ -181,14 +181,13 @@ Public Class DummyData
 
     Public Function GetRandomString(ByVal iLength As Integer) As String
         Dim sRndString As String = ""
-        Dim rndNum As System.Random = rn
         Dim iRnd As Integer
 
         ' An iLength of zero or less returns an empty string.
         For i = 1 To iLength
             ' The upper bound is exclusive, so codes 32 to 125 are produced, from space through
             ' "}".
-            iRnd = rndNum.Next(32, 126)
+            iRnd = rn.Next(32, 126)
             sRndString &= ChrW(iRnd)
         Next
 
