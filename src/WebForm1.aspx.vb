@@ -78,7 +78,7 @@ Public Class WebForm1
 
 
     Public Sub setChartProp() ' Init all prop chart
-        RadHtmlChart1.PlotArea.Series.Add(genAsixY("Time", "Pass_Count"))
+        RadHtmlChart1.PlotArea.Series.Add(genPieSeries("Time", "Pass_Count"))
         RadHtmlChart1.PlotArea.Appearance.FillStyle.BackgroundColor = Drawing.Color.White
         RadHtmlChart1.PlotArea.XAxis.LabelsAppearance.DataFormatString = "dd{0}"
         RadHtmlChart1.PlotArea.XAxis.TitleAppearance.Text = "Buttom Title"
@@ -114,13 +114,13 @@ Public Class WebForm1
         ' -------------------- End of Artificial action
     End Sub
 
-    Private Function genAsixY(LabelsAppearance As String, DataFieldY As String) As Telerik.Web.UI.SeriesBase
-        Dim PierSire As New PieSeries
-        PierSire.LabelsAppearance.DataField = LabelsAppearance
-        PierSire.DataFieldY = DataFieldY
-        PierSire.TooltipsAppearance.DataFormatString = " {0} p"
-        PierSire.LabelsAppearance.DataFormatString = "{0}"
-        Return PierSire
+    Private Function genPieSeries(LabelsDataField As String, DataFieldY As String) As Telerik.Web.UI.SeriesBase
+        Dim series As New PieSeries
+        series.LabelsAppearance.DataField = LabelsDataField
+        series.DataFieldY = DataFieldY
+        series.TooltipsAppearance.DataFormatString = " {0} p"
+        series.LabelsAppearance.DataFormatString = "{0}"
+        Return series
     End Function
 
     Protected Sub btn_Chart_Click(sender As Object, e As EventArgs) Handles btn_Chart.Click
