@@ -106,10 +106,10 @@ Public Class WebForm1
         RadGrid1.Rebind()
 
         'Artificial action to rearrange grid. 
-        Dim ScriptChart As String = Convert.ToString("function f(){WindowResize(") + "); Sys.Application.remove_load(f);}Sys.Application.add_load(f);"
+        Dim ScriptGrid As String = "function f(){WindowResize(); Sys.Application.remove_load(f);}Sys.Application.add_load(f);"
         ' Registered through ScriptManager so it also runs after an AJAX partial update; f removes
         ' itself so WindowResize runs once per update.
-        ScriptManager.RegisterStartupScript(Page, Page.GetType(), "key", ScriptChart, True)
+        ScriptManager.RegisterStartupScript(Page, Page.GetType(), "key", ScriptGrid, True)
 
         ' -------------------- End of Artificial action
     End Sub
